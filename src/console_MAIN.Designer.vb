@@ -45,7 +45,7 @@ Partial Class console_MAIN
         Me.Label2 = New System.Windows.Forms.Label()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.TextBox_DriverSourceDir = New System.Windows.Forms.TextBox()
-        Me.ListBox_ConsoleOutput = New System.Windows.Forms.ListBox()
+        Me.ListBox_ConsoleOutput = New ConsoleListBox()
         Me.ProgressBar1 = New System.Windows.Forms.ProgressBar()
         Me.Label_CurrentAction = New System.Windows.Forms.Label()
         Me.Label4 = New System.Windows.Forms.Label()

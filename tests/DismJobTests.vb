@@ -103,6 +103,22 @@ Public Class DismJobTests
     End Sub
 
     <Fact>
+    Public Sub SaveRunsOnItsOwnThreadWhileTheConsoleScrollsToItsLastLine()
+        Settings.DISMOutput = True
+        Main.MountWIM(Image)
+        Main.SaveImageCheck()
+        Dim deadline = Date.Now.AddSeconds(30)
+        Dim items = Main.ListBox_ConsoleOutput.Items
+        Do While CStr(items(items.Count - 1)) <> "No images currently mounted by application." AndAlso Date.Now < deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+        Application.DoEvents()
+        Assert.False(Main.WIMMounted)
+        Assert.Equal(items.Count - 1, Main.ListBox_ConsoleOutput.SelectedIndex)
+    End Sub
+
+    <Fact>
     Public Sub DiscardUnmountsAndLeavesTheImageAsItWas()
         Dim before = File.ReadAllBytes(Image)
         Main.MountWIM(Image)
