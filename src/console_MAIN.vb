@@ -226,11 +226,10 @@ Public Class console_MAIN
                     MessageBox.Show("Rogue files have been found in the Mount directory this application uses.  When OK is pressed, this application will attempt to delete this files.  If you placed them there on purpose, you should save what you need and copy them into a mounted WIM after one has been mounted with this application.", "Rogue Files Found!")
                     Dim NumberOfItemsRemoved As Integer = 0
                     Try
-                        ' Directory.Delete without the recursive flag removes only empty folders;
-                        ' a folder that still has content throws and jumps to the Catch, so no
-                        ' later entry is tried.
+                        ' Each folder is deleted together with its content, as leftovers of an
+                        ' interrupted mount are folders that still hold files.
                         For Each Folder As String In Directory.GetDirectories(My.Settings.AppData & "\Mount")
-                            Directory.Delete(Folder)
+                            Directory.Delete(Folder, True)
                             ListBox_ConsoleOutput.Items.Add("Directory: " & Folder & " deleted.")
                             ListBox_ConsoleOutput.SelectedIndex = ListBox_ConsoleOutput.Items.Count - 1
                             NumberOfItemsRemoved += 1

@@ -52,7 +52,8 @@ Public Class DismJobTests
 
     <Fact>
     Public Sub StartUpCheckRemovesStrayFilesOrShowsTheMountedImage()
-        Directory.CreateDirectory(MountFolder & "\stray folder")
+        Directory.CreateDirectory(MountFolder & "\stray folder\Windows")
+        File.WriteAllText(MountFolder & "\stray folder\Windows\a.txt", "left over")
         File.WriteAllText(MountFolder & "\stray.txt", "stray")
         Assert.Equal({"Rogue Files Found!", "Rogue items deleted"}, CloseMessageBoxes(Sub() Main.MountCheck()))
         Assert.Empty(Directory.EnumerateFileSystemEntries(MountFolder))
