@@ -1,8 +1,8 @@
 ' Lets the user pick the ADK DISM executable and finishes first-run setup once the path passes a
 ' check. Browsing stores the trimmed path in ADKPath and in the ADKPath setting and enables Next,
-' while cancelling disables Next. Next re-checks the text box and saves settings with FirstRun
-' cleared. It then unlocks console_MAIN's controls except four, shows console_FirstRun2 and
-' closes.
+' while cancelling disables Next. Next re-checks the text box, keeps its path in the ADKPath
+' setting and saves settings with FirstRun cleared. It then unlocks console_MAIN's controls
+' except four, shows console_FirstRun2 and closes.
 Public Class console_FirstRun1
 
     Public ADKPath As String = ""
@@ -27,8 +27,8 @@ Public Class console_FirstRun1
         TextBox_ADKPath.Text = ADKPath
         Button_Next.Enabled = True
 
-        ' This only changes the setting in memory; it is written to disk by the Save call in
-        ' Button_Next_Click.
+        ' This only changes the setting in memory; Button_Next_Click sets it again from the text
+        ' box, which may have been edited since, and writes it to disk.
         My.Settings.ADKPath = ADKPath
 
     End Sub
@@ -42,6 +42,7 @@ Public Class console_FirstRun1
         If TextBox_ADKPath.Text.Contains("dism.exe") Then
 
             'Unset First Run Wizard - leave it enabled until here in case they cancel out without selecting an ADK
+            My.Settings.ADKPath = TextBox_ADKPath.Text
             My.Settings.FirstRun = False
             My.Settings.Save()
 

@@ -211,13 +211,15 @@ Public Class console_MAIN
                 End If
 
             End While
+            MountedWIM.WaitForExit()
 
             ' The cleanup runs only when DISM reports no mount at this folder, because a mounted
-            ' image's contents would otherwise be taken for stray files.
+            ' image's contents would otherwise be taken for stray files; a DISM run that failed
+            ' reported nothing, so the folder is then left alone.
             If Not WIMMounted Then
                 ' Count here is the LINQ extension over the enumerated entries; any file or
                 ' subfolder at the top level of the Mount folder triggers the cleanup.
-                If Directory.EnumerateFileSystemEntries(My.Settings.AppData & "\Mount").Count > 0 Then
+                If MountedWIM.ExitCode = 0 AndAlso Directory.EnumerateFileSystemEntries(My.Settings.AppData & "\Mount").Count > 0 Then
                     ListBox_ConsoleOutput.Items.Add("Rogue files are present in application WIM mounting directory.  Waiting for user interaction.")
                     ListBox_ConsoleOutput.SelectedIndex = ListBox_ConsoleOutput.Items.Count - 1
 
@@ -252,9 +254,10 @@ Public Class console_MAIN
                     End Try
                 End If
                 ' Both radio buttons are set explicitly because they are disabled and only show
-                ' the state; the same is done in the mounted branch.
+                ' the state; the same is done in the mounted branch. No image is loaded any more.
                 RadioButton_MountNo.Checked = True
                 RadioButton_MountYes.Checked = False
+                TextBox_LoadedImage.Text = ""
                 ListBox_ConsoleOutput.Items.Add("No images currently mounted by application.")
                 ListBox_ConsoleOutput.SelectedIndex = ListBox_ConsoleOutput.Items.Count - 1
             Else
@@ -471,7 +474,7 @@ Public Class console_MAIN
                         ListBox_ConsoleOutput.SelectedIndex = ListBox_ConsoleOutput.Items.Count - 1
                     End If
                 ElseIf Line.Contains("The request is not supported") Then
-                    Label_CurrentAction.Text = "No WIM nounted."
+                    Label_CurrentAction.Text = "No WIM mounted."
                 ElseIf Line.Contains("Saving") Then
                     Label_CurrentAction.Text = "Saving WIM..."
                 ElseIf Line.Contains("Unmounting image") Then
@@ -562,7 +565,7 @@ Public Class console_MAIN
                         ListBox_ConsoleOutput.SelectedIndex = ListBox_ConsoleOutput.Items.Count - 1
                     End If
                 ElseIf Line.Contains("The request is not supported") Then
-                    Label_CurrentAction.Text = "No WIM nounted."
+                    Label_CurrentAction.Text = "No WIM mounted."
                 ElseIf Line.Contains("Saving") Then
                     Label_CurrentAction.Text = "Saving WIM..."
                 ElseIf Line.Contains("Unmounting image") Then

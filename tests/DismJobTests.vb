@@ -67,6 +67,11 @@ Public Class DismJobTests
         Assert.True(restarted.RadioButton_MountYes.Checked)
         Assert.Equal(Image, restarted.TextBox_LoadedImage.Text)
         restarted.Close()
+
+        ' A DISM that fails to list the mounts leaves the mounted image's files alone.
+        Settings.ADKPath = "/bin/false"
+        Assert.Empty(CloseMessageBoxes(Sub() Main.MountCheck()))
+        Assert.Equal("setup", File.ReadAllText(MountFolder & "\setup.txt"))
     End Sub
 
     <Fact>
@@ -101,6 +106,8 @@ Public Class DismJobTests
         Assert.False(Main.WIMMounted)
         Assert.Contains("Windows/INF/oem0.inf", ImageEntries())
         Assert.Empty(Directory.EnumerateFileSystemEntries(MountFolder))
+        Main.UnMountWIM(Image)
+        Assert.Equal("No WIM mounted.", Main.Label_CurrentAction.Text)
     End Sub
 
     <Fact>
@@ -126,6 +133,7 @@ Public Class DismJobTests
         File.WriteAllText(MountFolder & "\added.txt", "added")
         Main.DiscardUnMountWIM(Image)
         Assert.False(Main.WIMMounted)
+        Assert.Equal("", Main.TextBox_LoadedImage.Text)
         Assert.Equal(before, File.ReadAllBytes(Image))
         Assert.Empty(Directory.EnumerateFileSystemEntries(MountFolder))
     End Sub

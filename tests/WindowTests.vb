@@ -19,8 +19,8 @@ Public Class WindowTests
         Assert.Equal({"Must Supply ADK"}, CloseMessageBoxes(Sub() wizard.Button_Next.PerformClick()))
         Assert.True(Settings.FirstRun)
 
-        ' What Browse does with a chosen file.
-        Settings.ADKPath = "/opt/kits/dism.exe"
+        ' Browse stored one file, then the path in the box was changed to another.
+        Settings.ADKPath = "/opt/kits/old/dism.exe"
         wizard.TextBox_ADKPath.Text = " /opt/kits/dism.exe "
         wizard.Button_Next.PerformClick()
         Settings.Reload()
