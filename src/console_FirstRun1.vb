@@ -41,8 +41,9 @@ Public Class console_FirstRun1
         'Make sure a DISM utility is supplied
         If TextBox_ADKPath.Text.Contains("dism.exe") Then
 
-            'Unset First Run Wizard - leave it enabled until here in case they cancel out without selecting an ADK
             My.Settings.ADKPath = TextBox_ADKPath.Text
+
+            'Unset First Run Wizard - leave it enabled until here in case they cancel out without selecting an ADK
             My.Settings.FirstRun = False
             My.Settings.Save()
 
