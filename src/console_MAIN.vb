@@ -725,7 +725,7 @@ Public Class console_MAIN
     '################
     'Menu Bar Items
 
-    Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem.Click
+    Private Sub SettingsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SettingsToolStripMenuItem.Click
         ' Reuses the settings window if it is already open instead of showing it again.
         If console_Settings.Visible Then
             console_Settings.Focus()
@@ -735,10 +735,9 @@ Public Class console_MAIN
     End Sub
 
     ''' <summary>
-    ''' Same reuse rule for the About window, which is opened from the item named
-    ''' AboutToolStripMenuItem1.
+    ''' Same reuse rule for the About window.
     ''' </summary>
-    Private Sub AboutToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem1.Click
+    Private Sub AboutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AboutToolStripMenuItem.Click
         If console_About.Visible Then
             console_About.Focus()
         Else
